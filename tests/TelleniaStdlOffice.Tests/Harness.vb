@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 Imports Microsoft.Win32
 Imports OutlookHost
@@ -107,6 +108,52 @@ Friend Module Harness
         Return Directory.GetFiles(Path.GetTempPath(), "*.msg")
     End Function
 
+    <DllImport("libc")>
+    Private Function dup(ByVal fd As Integer) As Integer
+    End Function
+
+    <DllImport("libc")>
+    Private Function dup2(ByVal fd As Integer, ByVal newFd As Integer) As Integer
+    End Function
+
+    <DllImport("libc")>
+    Private Function close(ByVal fd As Integer) As Integer
+    End Function
+
+    ''' <summary>
+    ''' Runs the action with this process's standard output going to a new file, which the
+    ''' programs that it starts then write to. Gives the file's text once it holds the text.
+    ''' </summary>
+    Public Function OutputOfStartedPrograms(ByVal action As Action, ByVal text As String) As String
+        Dim file As String = Path.GetTempFileName()
+        Using stream As New FileStream(file, FileMode.Create, FileAccess.Write, FileShare.ReadWrite)
+            Dim saved As Integer = dup(1)
+            dup2(stream.SafeFileHandle.DangerousGetHandle().ToInt32(), 1)
+            Try
+                action()
+            Finally
+                dup2(saved, 1)
+                close(saved)
+            End Try
+        End Using
+
+        Dim deadline As Date = Date.Now.AddSeconds(20)
+        Do
+            Using reader As New StreamReader(New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                Dim printed As String = reader.ReadToEnd()
+                If printed.Contains(text) OrElse Date.Now > deadline Then Return printed
+            End Using
+            Threading.Thread.Sleep(50)
+        Loop
+    End Function
+
+    Public Sub StopAllStdl()
+        For Each running As Process In Process.GetProcessesByName("Swift To-Do List")
+            running.Kill()
+            running.WaitForExit()
+        Next
+    End Sub
+
 End Module
 
 ''' <summary>
@@ -124,7 +171,7 @@ Public Class RunningStdl
         AddHandler Process.OutputDataReceived,
             Sub(sender, e)
                 SyncLock _lines
-                    _lines.Add(e.Data)
+                    If e.Data IsNot Nothing Then _lines.Add(e.Data)
                 End SyncLock
             End Sub
         Process.BeginOutputReadLine()
@@ -138,15 +185,28 @@ Public Class RunningStdl
         Dim deadline As Date = Date.Now.AddSeconds(20)
         Do
             SyncLock _lines
-                If _lines.Any(Function(line) line IsNot Nothing AndAlso line.Contains(text)) Then Return _lines.ToArray()
+                If _lines.Any(Function(line) line.Contains(text)) Then Return _lines.ToArray()
             End SyncLock
             Assert.True(Date.Now < deadline, "The to-do program did not print " & text)
             Threading.Thread.Sleep(50)
         Loop
     End Function
 
+    ''' <summary>
+    ''' Ends the program as a user does, with Enter, and gives all that it printed.
+    ''' </summary>
+    Public Function Quit() As String()
+        If Not Process.HasExited Then
+            Process.StandardInput.WriteLine()
+            If Not Process.WaitForExit(10000) Then Process.Kill()
+            Process.WaitForExit()
+        End If
+        SyncLock _lines
+            Return _lines.ToArray()
+        End SyncLock
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
-        Process.StandardInput.WriteLine()
-        If Not Process.WaitForExit(10000) Then Process.Kill()
+        Quit()
     End Sub
 End Class

@@ -1,7 +1,8 @@
 ' Stand-in for the to-do program (STDL) that the add-in hands its items to: a console program that
 ' keeps a task list in memory. It serves IStdlApi (the add-in's contract) over TCP on this
 ' machine, publishes its endpoint's address where the add-in looks for it by process Id, takes
-' the -import files of its command line the same way, and runs until Enter is pressed.
+' the -import files of its command line the same way, and runs until Enter is pressed. Off
+' Windows the build bundles it into the native executable "Swift To-Do List.exe" (Stdl.vbproj).
 '   --install    writes its entry in the uninstall catalogue, with its own folder as install location
 '   --uninstall  removes that entry
 Imports System.IO

@@ -35,11 +35,20 @@ Public Class SendTests
     End Sub
 
     <Fact>
-    Public Sub InspectorAddTaskHandsTheOpenItemToTheRunningProgram()
+    Public Sub InspectorAddTaskHandsTheOpenItemOnceToTheRunningProgram()
         Settings.Options_ShowAddTaskWindow = False
         Settings.Options_BringStdlToFront = False
         Using stdl As New RunningStdl()
-            Dim outlook As Host = StartOutlook("12")
+            Dim outlook As Host = StartOutlook("11")
+            outlook.Execute("select 1")
+            outlook.Execute("open")
+            outlook.Execute("close")
+            outlook.Execute("select 2")
+            outlook.Execute("open")
+            outlook.Execute("click Add Task")
+            outlook.Execute("quit")
+
+            outlook = StartOutlook("12")
             outlook.Execute("folder Tasks")
             outlook.Execute("select 2")
             outlook.Execute("open")
@@ -47,7 +56,7 @@ Public Class SendTests
             outlook.Execute("quit")
 
             Dim lines As String() = stdl.Quit()
-            Assert.Equal({"import window not shown", "task 1: Call the plumber", "closed"}, lines.Skip(1).Take(3))
+            Assert.Equal({"import window not shown", "task 1: Team lunch", "import window not shown", "task 2: Call the plumber", "closed"}, lines.Skip(1))
         End Using
         Settings.Options_BringStdlToFront = True
     End Sub

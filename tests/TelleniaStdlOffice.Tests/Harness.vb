@@ -62,8 +62,8 @@ Friend Module Harness
     End Function
 
     ''' <summary>
-    ''' Runs the action on the next modal dialog, from within the dialog's own message loop.
-    ''' Dispose the timer at the end of the test.
+    ''' Runs the action on the next modal dialog, from within the dialog's own message loop; a
+    ''' failing action closes the dialog. Dispose the timer at the end of the test.
     ''' </summary>
     Public Function WhenDialogOpens(ByVal action As Action(Of Form)) As Timer
         Dim timer As New Timer() With {.Interval = 100}
@@ -72,7 +72,11 @@ Friend Module Harness
                 Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
                 If dialog Is Nothing Then Return
                 timer.Stop()
-                action(dialog)
+                Try
+                    action(dialog)
+                Catch ex As Exception
+                    dialog.Close()
+                End Try
             End Sub
         timer.Start()
         Return timer

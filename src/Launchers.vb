@@ -27,7 +27,12 @@ Friend Module Launchers
     ''' Opens STDL's download page in the browser.
     ''' </summary>
     Public Sub LaunchDownloadUrl()
-        Process.Start(DOWNLOAD_URL)
+        ' Mono cannot start an address through the shell on Linux: xdg-open hands it to the browser.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", DOWNLOAD_URL)
+        Else
+            Process.Start(DOWNLOAD_URL)
+        End If
     End Sub
 
 End Module

@@ -126,9 +126,10 @@ Friend Module Harness
 
     ''' <summary>
     ''' Runs the action with this process's standard output going to a new file, which the
-    ''' programs that it starts then write to. Gives the file's text once it holds the text.
+    ''' programs that it starts then write to. Gives the file's text once it holds the text, or
+    ''' after the given seconds.
     ''' </summary>
-    Public Function OutputOfStartedPrograms(ByVal action As Action, ByVal text As String) As String
+    Public Function OutputOfStartedPrograms(ByVal action As Action, ByVal text As String, Optional ByVal seconds As Integer = 20) As String
         Dim file As String = Path.GetTempFileName()
         Using stream As New FileStream(file, FileMode.Create, FileAccess.Write, FileShare.ReadWrite)
             Dim saved As Integer = dup(1)
@@ -141,7 +142,7 @@ Friend Module Harness
             End Try
         End Using
 
-        Dim deadline As Date = Date.Now.AddSeconds(20)
+        Dim deadline As Date = Date.Now.AddSeconds(seconds)
         Do
             Using reader As New StreamReader(New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                 Dim printed As String = reader.ReadToEnd()

@@ -152,4 +152,32 @@ Public Class SendTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub WithoutAnInstallationThePromptsNoOpensNothingAndYesGivesTheDownloadPageToTheBrowser()
+        Dim browser As String = Environment.GetEnvironmentVariable("BROWSER")
+        Try
+            DeleteCatalogEntry()
+            Environment.SetEnvironmentVariable("BROWSER", "echo")
+            Dim outlook As Host = StartOutlook("11")
+            outlook.Execute("select 1")
+            Dim prompts As New List(Of Form)
+            Dim addTask = Sub(yes As Boolean)
+                              Using WhenDialogOpens(Sub(dialog)
+                                                        prompts.Add(dialog)
+                                                        Dim answer = If(yes, dialog.AcceptButton, dialog.CancelButton)
+                                                        answer.PerformClick()
+                                                    End Sub)
+                                  outlook.Execute("click Add Task")
+                              End Using
+                          End Sub
+
+            Assert.Equal("", OutputOfStartedPrograms(Sub() addTask(False), "https://", 2))
+            Assert.Equal("https://www.tellenia.com/", OutputOfStartedPrograms(Sub() addTask(True), "https://").Trim())
+            outlook.Execute("quit")
+            Assert.Equal(2, prompts.Count)
+        Finally
+            Environment.SetEnvironmentVariable("BROWSER", browser)
+        End Try
+    End Sub
+
 End Class

@@ -106,7 +106,7 @@ Partial Public Class Addin
             Dim activeWindow As Object = Application.ActiveWindow()
             Using inspector As _Inspector = Application.ActiveInspector()
                 If activeWindow IsNot Nothing Then
-                    isActiveWindowInspector = (activeWindow Is inspector)
+                    isActiveWindowInspector = (TypeOf activeWindow Is _Inspector)
                     DirectCast(activeWindow, IDisposable).Dispose()
                 End If
 

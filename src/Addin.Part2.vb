@@ -33,7 +33,7 @@ Partial Public Class Addin
             HKCU.Close()
 
             ' Mark the add-in to load at startup.
-            Registry.CurrentUser.CreateSubKey(REGISTRY_PATH)
+            Registry.CurrentUser.CreateSubKey(REGISTRY_PATH).Close()
             Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey(REGISTRY_PATH, True)
             ' 3 combines loaded (1) with load at startup (2).
             key.SetValue("LoadBehavior", Convert.ToInt32(3))

@@ -160,7 +160,9 @@ Partial Public Class Addin
                 Sub()
                     RemoveHandler typedInspector.CloseEvent, closeEventHandler
                     RemoveUiInspector(typedInspector)
-                    rawInspector.Dispose()
+                    ' False keeps the Add Task click handler, which this inspector's button may
+                    ' bear, for the inspectors opened later.
+                    rawInspector.Dispose(False)
                 End Sub)
             AddHandler typedInspector.CloseEvent, closeEventHandler
         End If
@@ -183,7 +185,7 @@ Partial Public Class Addin
                 Dim activeWindow As Object = Application.ActiveWindow()
                 ' The inspector is judged by its current item only when it is the window in front.
                 ' Otherwise the explorer selection decides whether Add Task is enabled.
-                If activeWindow IsNot Nothing AndAlso activeWindow Is inspector Then
+                If activeWindow IsNot Nothing AndAlso TypeOf activeWindow Is _Inspector Then
                     isSupported = ItemWrapper.IsSupported(inspector.CurrentItem)
                 Else
                     Using explorer As _Explorer = Application.ActiveExplorer()
@@ -609,6 +611,7 @@ Partial Public Class Addin
                           ex.Message, _
                           Environment.NewLine)
 
+        MessageBox.Show("An error occured." + msg, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     Public Function GetButtonImage(ByVal control As IRibbonControl) As Bitmap

@@ -33,6 +33,7 @@ Friend Module DebugHelpers
                 sb.AppendLine("Access denied")
             End Try
         Next
+        Debug.Write(sb.ToString())
     End Sub
 
 End Module

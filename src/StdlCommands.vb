@@ -52,6 +52,9 @@ Friend Class StdlCommands
 
     Private Sub SendMessagesToStdl(stdlProcess As Process, mailItems As IEnumerable(Of ItemWrapper), allowNewInstance As Boolean)
 
+        ' Several instances ran and the user chose none: nothing is exported or sent.
+        If stdlProcess Is Nothing AndAlso Not allowNewInstance Then Return
+
         Dim exportedFiles As List(Of String) = ExportItemsToFiles(mailItems)
         ' Nothing means export failed and the user has already been shown a message.
         If exportedFiles Is Nothing Then Return
@@ -101,8 +104,11 @@ Friend Class StdlCommands
                 Next
 
                 Launchers.LaunchStdl(instanceName, args)
+            Else
+                files.ToList().ForEach(AddressOf IO.File.Delete)
             End If
         Else
+            files.ToList().ForEach(AddressOf IO.File.Delete)
             Select Case MessageBox.Show("We were unable to detect your Swift To-Do List installation. Would you like to download setup file and install program?" & vbCrLf & "Installation does not require administrator privilegies.", ThisAddInName, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
                 Case DialogResult.Yes
                     Launchers.LaunchDownloadUrl()
@@ -131,7 +137,8 @@ Friend Class StdlCommands
 
                 exportedFiles.Add(tempFilePath)
             Next
-        Catch ee As System.ExecutionEngineException
+        Catch ee As Exception
+            exportedFiles.ForEach(AddressOf IO.File.Delete)
             MessageBox.Show("Export failed. Unable to export e-mail items from Outlook.", ThisAddInName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
@@ -151,13 +158,12 @@ Friend Class StdlCommands
 
         If SelectedStdlInstance IsNot Nothing Then
             If IsResponding(SelectedStdlInstance) Then
-                GoTo SelectedInstanceIsResponding
+                Return SelectedStdlInstance
             Else
                 ' A remembered instance that no longer answers is forgotten.
                 SelectedStdlInstance = Nothing
             End If
         End If
-SelectedInstanceIsResponding:
 
         Dim stdlProcesses As IEnumerable(Of Process) = FindStdlProcesses()
 
@@ -174,9 +180,6 @@ SelectedInstanceIsResponding:
         Else
             proc = stdlProcesses.FirstOrDefault()
         End If
-
-        ' The lookup result always replaces the remembered instance, including with Nothing.
-        SelectedStdlInstance = proc
 
         Return proc
     End Function

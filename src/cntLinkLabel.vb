@@ -31,7 +31,7 @@ Friend Class cntLinkLabel
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, keyData As System.Windows.Forms.Keys) As Boolean
-        If keyData = Keys.Enter Then
+        If keyData = Keys.Enter AndAlso Me.Links.Count > 0 Then
             bInternalLinkClicked = True
             Dim ee As New LinkLabelLinkClickedEventArgs(Me.Links(0))
             OnLinkClicked(ee)

@@ -78,10 +78,12 @@ Namespace NetOffice.OutlookApi
         End Function
 
         ''' <summary>
-        ''' The open inspector that was in front last, whichever window is in front now.
+        ''' The open inspector that was in front last, whichever window is in front now, in a new
+        ''' wrapper on each call, as NetOffice gives it.
         ''' </summary>
         Public Function ActiveInspector() As _Inspector
-            Return _outlook._inspectors.Open.LastOrDefault()
+            Dim inspector As Inspector = _outlook._inspectors.Open.LastOrDefault()
+            Return If(inspector Is Nothing, Nothing, New _Inspector(inspector.CurrentItem, inspector.CommandBars))
         End Function
 
         Public Function ActiveWindow() As Object

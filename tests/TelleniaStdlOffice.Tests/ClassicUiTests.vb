@@ -62,8 +62,7 @@ Public Class ClassicUiTests
         Dim outlook As Host = StartOutlook("11")
         outlook.Execute("select 1")
         outlook.Execute("open")
-        Dim inspector As Inspector = CType(outlook.Outlook.ActiveInspector(), Inspector)
-        Dim bar = inspector.CommandBars("TelleniaStdlCommandBar")
+        Dim bar = outlook.Outlook.ActiveInspector().CommandBars("TelleniaStdlCommandBar")
         Assert.True(bar.Visible)
         Assert.True(Button(bar, "Add Task").Enabled)
 

@@ -49,4 +49,20 @@ Public Class RibbonTests
         Assert.Equal({"shown", "shown", "hidden"}, mailGroup.Select(Function(line) line.Split(":"c)(1).Split(","c)(0).Trim()))
     End Sub
 
+    <Fact>
+    Public Sub AnOpenedMailInFrontShowsItsGroupWhileTheExplorerShowsTheCalendar()
+        Dim output As New StringWriter()
+        Dim outlook As Host = StartOutlook("12", output)
+        outlook.Execute("select 1")
+        outlook.Execute("open")
+        outlook.Execute("folder Calendar")
+        outlook.Execute("select 1")
+        outlook.Execute("open")
+        outlook.Execute("close")
+        outlook.Execute("ribbon Microsoft.Outlook.Mail.Read")
+        outlook.Execute("quit")
+
+        Assert.Contains("group StdlGroupReadMail 'To-Do List': shown, enabled", output.ToString())
+    End Sub
+
 End Class

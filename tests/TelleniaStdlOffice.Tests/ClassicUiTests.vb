@@ -1,5 +1,4 @@
 Imports NetOffice.OfficeApi.Enums
-Imports NetOffice.OutlookApi
 Imports OutlookHost
 Imports Xunit
 

@@ -9,28 +9,28 @@ Partial Public Class Addin
     <ComRegisterFunction()>
     Public Shared Sub RegisterFunction(ByVal type As Type)
         Try
-            Dim existingRegistryAssembly As Assembly = Assembly.GetAssembly(GetType(Addin))
+            Dim addinAssembly As Assembly = Assembly.GetAssembly(GetType(Addin))
 
-            Dim HKCU As RegistryKey = Nothing
+            Dim classesRootKey As RegistryKey = Nothing
 
             ' CodeBase is written under both the versioned and the plain InprocServer32 key, so
             ' COM can find the assembly by its path.
-            HKCU = Registry.ClassesRoot.CreateSubKey("CLSID\\{" + type.GUID.ToString().ToUpper() + "}\\InprocServer32\\" + My.Application.Info.Version.ToString())
-            HKCU.SetValue("CodeBase", existingRegistryAssembly.CodeBase)
-            HKCU.Close()
+            classesRootKey = Registry.ClassesRoot.CreateSubKey("CLSID\\{" + type.GUID.ToString().ToUpper() + "}\\InprocServer32\\" + My.Application.Info.Version.ToString())
+            classesRootKey.SetValue("CodeBase", addinAssembly.CodeBase)
+            classesRootKey.Close()
 
-            HKCU = Registry.ClassesRoot.CreateSubKey("CLSID\\{" + type.GUID.ToString().ToUpper() + "}\\InprocServer32")
-            HKCU.SetValue("CodeBase", existingRegistryAssembly.CodeBase)
-            HKCU.Close()
+            classesRootKey = Registry.ClassesRoot.CreateSubKey("CLSID\\{" + type.GUID.ToString().ToUpper() + "}\\InprocServer32")
+            classesRootKey.SetValue("CodeBase", addinAssembly.CodeBase)
+            classesRootKey.Close()
 
-            HKCU = Registry.ClassesRoot.CreateSubKey("Interface\\{000C0601-0000-0000-C000-000000000046}")
+            classesRootKey = Registry.ClassesRoot.CreateSubKey("Interface\\{000C0601-0000-0000-C000-000000000046}")
             ' The default value is only written when it is absent. An existing value is never
             ' overwritten.
-            Dim i As String = CStr(HKCU.GetValue(""))
-            If IsNothing(i) Then
-                HKCU.SetValue("", "Office .NET Framework Lockback Bypass Key")
+            Dim defaultValue As String = CStr(classesRootKey.GetValue(""))
+            If IsNothing(defaultValue) Then
+                classesRootKey.SetValue("", "Office .NET Framework Lockback Bypass Key")
             End If
-            HKCU.Close()
+            classesRootKey.Close()
 
             ' Mark the add-in to load at startup.
             Registry.CurrentUser.CreateSubKey(REGISTRY_PATH).Close()

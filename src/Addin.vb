@@ -77,7 +77,7 @@ Partial Public Class Addin
     ''' Used as the command bar name both for lookup and for Add, so a bar that already exists under
     ''' this name is reused rather than duplicated.
     ''' </summary>
-    Private Shared ReadOnly COMMAND_BAR_TAG As String = "TelleniaStdlCommandBar"
+    Private Shared ReadOnly COMMAND_BAR_NAME As String = "TelleniaStdlCommandBar"
 
     Private explorerCommandBar As NetOffice.OfficeApi.CommandBar
     Private explorerAddTaskButton As NetOffice.OfficeApi.CommandBarButton
@@ -338,14 +338,14 @@ Partial Public Class Addin
         Try
             ' The indexer throws when no bar has this name, so an exception here means "not
             ' found".
-            commandBar = bars(COMMAND_BAR_TAG)
+            commandBar = bars(COMMAND_BAR_NAME)
         Catch ex As Exception
         End Try
 
         If commandBar Is Nothing Then
             ' Arguments are name, position, menu bar False and temporary True. A temporary bar is
             ' removed by Office when the application closes.
-            commandBar = bars.Add(COMMAND_BAR_TAG, MsoBarPosition.msoBarTop, False, True)
+            commandBar = bars.Add(COMMAND_BAR_NAME, MsoBarPosition.msoBarTop, False, True)
         End If
 
         ' Visibility follows the current folder or item type, so bars outside mail or task
@@ -447,7 +447,7 @@ Partial Public Class Addin
         Try
             Using bars As CommandBars = inspector.CommandBars
                 Try
-                    Dim commandBar As CommandBar = bars(COMMAND_BAR_TAG)
+                    Dim commandBar As CommandBar = bars(COMMAND_BAR_NAME)
                     If commandBar IsNot Nothing Then
 
                         ' All inspectors share one saved position, so the last inspector to close

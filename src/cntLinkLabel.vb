@@ -80,14 +80,14 @@ Friend Class cntLinkLabel
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
         Const WM_SETCURSOR As Integer = &H20
-        Dim Cursor As IntPtr
+        Dim handCursor As IntPtr
 
         If m.Msg = WM_SETCURSOR Then
             ' An empty LinkArea leaves WM_SETCURSOR to the base, so the default cursor is used.
             If Me.LinkArea.Length > 0 Then
                 'set hand cursor directly by loading type IDC_HAND (32649)
-                Cursor = LoadCursor(IntPtr.Zero, &H7F89)
-                SetCursor(Cursor)
+                handCursor = LoadCursor(IntPtr.Zero, &H7F89)
+                SetCursor(handCursor)
                 m.Result = IntPtr.Zero
                 ' Returning without the base call keeps the base handler from replacing the hand
                 ' cursor.

@@ -23,7 +23,7 @@ Partial Class frmOptions
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim tlpLayout As System.Windows.Forms.TableLayoutPanel
-        Dim Panel1 As System.Windows.Forms.Panel
+        Dim hrBottom As System.Windows.Forms.Panel
         Dim flpHeader As System.Windows.Forms.FlowLayoutPanel
         Dim hrTop As System.Windows.Forms.Panel
         Dim flpButtons As System.Windows.Forms.FlowLayoutPanel
@@ -37,7 +37,7 @@ Partial Class frmOptions
         Me.chkShowAddTaskWindow = New System.Windows.Forms.CheckBox()
         Me.chkBringStdlToFront = New System.Windows.Forms.CheckBox()
         tlpLayout = New System.Windows.Forms.TableLayoutPanel()
-        Panel1 = New System.Windows.Forms.Panel()
+        hrBottom = New System.Windows.Forms.Panel()
         flpHeader = New System.Windows.Forms.FlowLayoutPanel()
         hrTop = New System.Windows.Forms.Panel()
         flpButtons = New System.Windows.Forms.FlowLayoutPanel()
@@ -57,7 +57,7 @@ Partial Class frmOptions
         tlpLayout.BackColor = System.Drawing.Color.Transparent
         tlpLayout.ColumnCount = 1
         tlpLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        tlpLayout.Controls.Add(Panel1, 0, 3)
+        tlpLayout.Controls.Add(hrBottom, 0, 3)
         tlpLayout.Controls.Add(Me.tlpHeader, 0, 0)
         tlpLayout.Controls.Add(hrTop, 0, 1)
         tlpLayout.Controls.Add(flpButtons, 0, 4)
@@ -75,19 +75,19 @@ Partial Class frmOptions
         tlpLayout.Size = New System.Drawing.Size(455, 182)
         tlpLayout.TabIndex = 0
         '
-        'Panel1
+        'hrBottom
         '
-        Panel1.AutoSize = True
-        Panel1.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Panel1.BackColor = System.Drawing.SystemColors.WindowFrame
-        Panel1.Dock = System.Windows.Forms.DockStyle.Fill
-        Panel1.Location = New System.Drawing.Point(0, 141)
-        Panel1.Margin = New System.Windows.Forms.Padding(0)
-        Panel1.MaximumSize = New System.Drawing.Size(0, 1)
-        Panel1.MinimumSize = New System.Drawing.Size(0, 1)
-        Panel1.Name = "Panel1"
-        Panel1.Size = New System.Drawing.Size(455, 1)
-        Panel1.TabIndex = 2
+        hrBottom.AutoSize = True
+        hrBottom.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        hrBottom.BackColor = System.Drawing.SystemColors.WindowFrame
+        hrBottom.Dock = System.Windows.Forms.DockStyle.Fill
+        hrBottom.Location = New System.Drawing.Point(0, 141)
+        hrBottom.Margin = New System.Windows.Forms.Padding(0)
+        hrBottom.MaximumSize = New System.Drawing.Size(0, 1)
+        hrBottom.MinimumSize = New System.Drawing.Size(0, 1)
+        hrBottom.Name = "hrBottom"
+        hrBottom.Size = New System.Drawing.Size(455, 1)
+        hrBottom.TabIndex = 2
         '
         'tlpHeader
         '

@@ -107,7 +107,7 @@ Friend Class frmTextInputDialog
 
 #Region "Event Handlers"
 
-	Private Sub frmChoiceDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmTextInputDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Me.Text = Helpers.ThisAddInName
 		' Brings the input row in line with whatever Expanded was set to before the form
 		' loaded.

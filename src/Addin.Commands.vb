@@ -68,7 +68,7 @@ Partial Public Class Addin
                 ' passed on as it stands.
                 Dim items As IEnumerable(Of ItemWrapper) = Helpers.FilterAndWrapSupportedItems(selection)
 
-                StdlCommands.Instance.SendMessages(CType(items, IEnumerable(Of ItemWrapper)))
+                StdlCommands.Instance.SendMessages(items)
             Finally
                 Cursor.Current = activeCursor
             End Try
@@ -140,12 +140,8 @@ Partial Public Class Addin
 
     Private Function IsSupportedItemSelected(ByVal selection As Selection) As Boolean
         If selection Is Nothing Then Return False
-        Dim res = False
         Dim items As IEnumerable(Of ItemWrapper) = Helpers.FilterAndWrapSupportedItems(selection)
-        If items.Count > 0 Then
-            res = True
-        End If
-        Return res
+        Return items.Count > 0
     End Function
 
     Private Function IsSupportedItemSelected(ByVal explorer As Explorer) As Boolean

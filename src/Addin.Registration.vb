@@ -36,7 +36,7 @@ Partial Public Class Addin
             Registry.CurrentUser.CreateSubKey(REGISTRY_PATH).Close()
             Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey(REGISTRY_PATH, True)
             ' 3 combines loaded (1) with load at startup (2).
-            key.SetValue("LoadBehavior", Convert.ToInt32(3))
+            key.SetValue("LoadBehavior", 3)
             key.SetValue("FriendlyName", My.Application.Info.ProductName)
             key.SetValue("Description", My.Application.Info.Description)
             key.Close()

@@ -332,7 +332,6 @@ Partial Public Class Addin
     End Sub
 
     Private Function CreateUiCommandBar(ByVal bars As CommandBars) As CommandBar
-        Dim missing As Object = Reflection.Missing.Value
         Dim commandBar As CommandBar = Nothing
 
         Try

@@ -75,15 +75,14 @@ Friend Module Helpers
                         bFound = True
                     End If
                 End If
-                If Not bFound Then GoTo NextProcess
+                If Not bFound Then Continue For
                 ' Processes that have already exited are skipped.
-                If proc.HasExited() Then GoTo NextProcess
+                If proc.HasExited() Then Continue For
             Catch ex As Exception
                 'May be unable to access information about some processes (particulary if app is installed as service).
                 ' this should not be treated as fatal error
             End Try
             If bFound Then ProcessesFiltered.Add(proc)
-NextProcess:
         Next
 
         Return ProcessesFiltered
@@ -113,15 +112,15 @@ NextProcess:
         Return True
     End Function
 
-    Public Function GetTemporaryFileName(Optional ByVal [extension] As String = Nothing) As String
+    Public Function GetTemporaryFileName(Optional ByVal extension As String = Nothing) As String
         ' GetTempFileName creates an empty file with a unique name. It is deleted so the name with
         ' an extension appended can be used, for example a name ending in .tmp becomes one ending
         ' in .tmp.msg.
         Dim filename As String = System.IO.Path.GetTempFileName()
         File.Delete(filename)
-        If Not String.IsNullOrEmpty([extension]) Then
+        If Not String.IsNullOrEmpty(extension) Then
             ' Accepts the extension with or without a leading dot.
-            filename &= If([extension].StartsWith("."), [extension], "." & [extension])
+            filename &= If(extension.StartsWith("."), extension, "." & extension)
         End If
         Return filename
     End Function

@@ -120,7 +120,6 @@ Friend Class StdlCommands
     ''' Wired into every communication made through the one-argument CreateCommunication.
     ''' </summary>
     Private Sub Handle_CommunicationException(sender As Object, e As StdlCommunicationExceptionArgs)
-        Dim commApi As StdlCommunication = DirectCast(sender, StdlCommunication)
         Dim msg As String = "An error occured while communicating with Swift To-Do List. This might occur when application is opening, closing or has crashed."
 
         MessageBox.Show(msg, ThisAddInName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -208,7 +207,7 @@ Friend Class StdlCommands
                 If String.IsNullOrEmpty(title) Then
                     ' Falls back to the process name when there is no main window or its title
                     ' cannot be read.
-                    title = String.Format(proc.ProcessName)
+                    title = proc.ProcessName
                 End If
 
                 frm.Items.Add(New KeyValuePair(Of Process, String)(proc, title))

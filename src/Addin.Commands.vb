@@ -38,10 +38,10 @@ Partial Public Class Addin
     ''' </summary>
     Private ApplicationQuitted As Boolean = False
 
-    Private Const REGISTRY_PATH As String = "Software\Microsoft\Office\Outlook\Addins\Tellenia.StdlAddin"
+    Private Const REGISTRY_PATH As String = "Software\Microsoft\Office\Outlook\Addins\" & PROG_ID
 
     Public Function GetProgId() As String
-        Return "Tellenia.StdlAddin"
+        Return PROG_ID
     End Function
 
     ''' <summary>

@@ -13,8 +13,8 @@ Imports Microsoft.Win32
 Imports Tellenia.Stdl.Office.Interop.Extensibility
 
 <ComVisible(True)> _
-<ProgId("Tellenia.StdlAddin")> _
-<Guid("6A80FF4F-13D8-4BE3-AD84-915B304A0C1B")> _
+<ProgId(PROG_ID)> _
+<Guid(ADDIN_GUID_STR)> _
 Partial Public Class Addin
     Implements IRibbonExtensibility
     Implements IDTExtensibility2
@@ -490,9 +490,8 @@ Partial Public Class Addin
         End If
 
         control.Tag = tag
-        ' The "!<ProgId>" form names this add-in as the control's handler. It must match the
-        ' ProgId attribute and GetProgId.
-        control.OnAction = "!<Tellenia.StdlAddin>"
+        ' The "!<ProgId>" form names this add-in as the control's handler.
+        control.OnAction = "!<" & PROG_ID & ">"
 
         Return control
     End Function

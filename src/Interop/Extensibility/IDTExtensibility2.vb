@@ -6,7 +6,7 @@ Namespace Interop.Extensibility
 	''' COM interface implemented for the host. The GUID, DispIds and method order must stay as
 	''' declared, because the host binds to them rather than to names.
 	''' </summary>
-	<ComImport(), TypeLibType(4160S), Guid("B65AD801-ABAF-11D0-BB8B-00A0C90F2744")> _
+	<ComImport(), TypeLibType(TypeLibTypeFlags.FDual Or TypeLibTypeFlags.FDispatchable), Guid("B65AD801-ABAF-11D0-BB8B-00A0C90F2744")> _
 	 Public Interface IDTExtensibility2
 		<MethodImpl(MethodImplOptions.InternalCall), DispId(1)> Sub OnConnection(<[In](), MarshalAs(UnmanagedType.IDispatch)> ByVal Application As Object, <[In]()> ByVal ConnectMode As ext_ConnectMode, <[In](), MarshalAs(UnmanagedType.IDispatch)> ByVal AddInInst As Object, <[In](), MarshalAs(UnmanagedType.SafeArray, SafeArraySubType:=VarEnum.VT_VARIANT)> ByRef custom As System.Array)
 		<MethodImpl(MethodImplOptions.InternalCall), DispId(2)> Sub OnDisconnection(<[In]()> ByVal RemoveMode As ext_DisconnectMode, <[In](), MarshalAs(UnmanagedType.SafeArray, SafeArraySubType:=VarEnum.VT_VARIANT)> ByRef custom As System.Array)
